@@ -159,7 +159,7 @@ Public Class C_stamp
                 If File.Exists(pPointerFile) Then
                     Return (pPointerFile)
                 Else
-                    Return ("Images\point2.png")
+                    Return (Path.Combine("Images", "point2.png"))
                 End If
 
             End Get
@@ -249,7 +249,7 @@ Public Class C_stamp
             ' values remain for any element the file lacks.
             Me.pSizeBaseHeight = 80
             Me.pSizeBaseWidth = 80
-            Me.pPointerFile = Path.Combine(Application.StartupPath, "Images\point2.png")
+            Me.pPointerFile = Path.Combine(Application.StartupPath, "Images", "point2.png")
             Me.pStampColor = System.Drawing.Color.DeepPink.Name
             Me.pStampForm = StampFormID.NORMAL
             Me.pUseThis = False

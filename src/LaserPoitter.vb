@@ -256,7 +256,7 @@ Public Class LaserPoitter
 
             ' defPointerFile must be set before tsmZoomReset_Click, which copies it into
             ' pointerImageFile and draws with it.
-            defPointerFile = Path.Combine(Application.StartupPath, "Images\point2.png")
+            defPointerFile = Path.Combine(Application.StartupPath, "Images", "point2.png")
             pointerImageFile = defPointerFile
 
             tsmStampFormNNBColor.BackColor = Color.DeepPink

@@ -337,7 +337,7 @@ Public Class LaserPoitter_Stamp
 
         pBasePointer.Height = pWindowHeight
         pBasePointer.Width = pWindowWidth
-        pBasePointer.PointerFile = "Images\point2.png"
+        pBasePointer.PointerFile = Path.Combine("Images", "point2.png")
 
         pBasePointer.StampColor = ColorTranslator.ToHtml(pStampColor)
 
