@@ -94,13 +94,13 @@ Module M_Common
                             itm.StampColor = Ditm.StampColor And
                             itm.StampForm = Ditm.StampForm) Then
 
-                            ' When itm is in use, every stamp with the same look, ignoring group,
-                            ' is queued for removal.
-                            If (itm.IsUseThis) Then
-                                res.Add(Ditm)
+                            If (itm.Equals(Ditm)) Then
                                 Continue For
                             End If
-                            If (itm.Equals(Ditm)) Then
+                            ' When itm is in use, it stays and every other stamp with the same
+                            ' look, ignoring group, is queued for removal.
+                            If (itm.IsUseThis) Then
+                                res.Add(Ditm)
                                 Continue For
                             End If
                             ' itm now carries the new group name, so this matches a same-looking

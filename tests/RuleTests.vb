@@ -64,4 +64,16 @@ Public Class RuleTests
         Assert.Null(M_Common.MakeNormalPointer(lost))
     End Sub
 
+    <Fact>
+    Public Sub DeletingAGroupKeepsThePointerInUseAndDropsItsTwin()
+        Dim inUse = Entry(StampFormID.NORMAL, 100, 100, group:="G", inUse:=True)
+        Dim twin = Entry(StampFormID.NORMAL, 100, 100)
+        Dim other = Entry(StampFormID.NORMAL, 50, 50)
+        Dim lst As New ArrayList From {inUse, twin, other}
+        Assert.Equal(M_Common.RESULT_DELETE.DELETE, M_Common.DummyStampDelete("G", lst))
+        Assert.Equal(New Object() {inUse, other}, lst.ToArray())
+        Assert.Equal("グループなし", inUse.GroupName)
+        Assert.True(inUse.IsUseThis)
+    End Sub
+
 End Class
