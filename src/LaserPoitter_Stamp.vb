@@ -1203,9 +1203,9 @@ Public Class LaserPoitter_Stamp
                     tsmCircle_Click(sender, e)
                     tsmUseBitmap_Click(sender, e)
                 ElseIf item.StampForm = C_stamp.StampData.StampFormID.NORMALnoIMAGE Then
-                    tsmCircle.Checked = False
+                    tsmNormal.Checked = True
                     tsmUseBitmap.Checked = False
-                    tsmCircle_Click(sender, e)
+                    tsmNormal_Click(sender, e)
                     tsmUseBitmap_Click(sender, e)
                 ElseIf item.StampForm = C_stamp.StampData.StampFormID.CIRCLE Then
                     tsmCircle.Checked = True

@@ -61,4 +61,19 @@ Public Class StampTests
         Assert.Equal(2, Answered.Count)
     End Sub
 
+    <Fact>
+    Public Sub StampTakesARoundNoImageFavouriteAsAPlainRoundStamp()
+        WriteFavorites(Entry(StampFormID.SQUARE), Entry(StampFormID.NORMALnoIMAGE, 70, 70, "#0000FF"))
+        Dim st = OpenStamp(LaserPoitter_Stamp.StampFormKind.Square, 90, Color.Lime, New Point(100, 100))
+        Answer(UseEntry(1))
+        st.tsmFavorite.PerformClick()
+        Assert.Equal(New Size(70, 70), st.Size)
+        Assert.True(st.tsmNormal.Checked)
+        Assert.False(st.tsmCircle.Checked)
+        Assert.True(Covers(st.Region, 35, 35))
+        Assert.False(Covers(st.Region, 1, 1))
+        Assert.False(st.pbxSampImage.Visible)
+        Assert.Equal(Color.Blue.ToArgb(), st.BackColor.ToArgb())
+    End Sub
+
 End Class
