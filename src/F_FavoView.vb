@@ -265,9 +265,9 @@ Public Class F_FavoView
                             Dim fs() As String = IO.Directory.GetFiles(filename)
                             Dim ds() As String = IO.Directory.GetDirectories(filename)
                             Dim dfs() As String = fs.Concat(ds).ToArray
-                            Dim gp() As String = filename.Split("\"c)
+                            Dim gp() As String = filename.Split(IO.Path.DirectorySeparatorChar)
                             ' The last path part names the group, e.g. "C:\Stamps\Red" gives
-                            ' "Red".
+                            ' "Red" ("/Stamps/Red" where the separator is "/").
                             _grpNameList.Add(gp(gp.Count - 1))
 
                             If dfs.Count > 0 Then

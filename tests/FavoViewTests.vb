@@ -98,6 +98,17 @@ Public Class FavoViewTests
     End Sub
 
     <Fact>
+    Public Sub DroppedFolderGroupsItsImagesByFolderNames()
+        Directory.CreateDirectory(Path.Combine("Stamps", "Red"))
+        MakeImage(Path.Combine("Stamps", "Red", "a.png"), Color.Blue)
+        MakeImage(Path.Combine("Stamps", "b.png"), Color.Blue)
+        Dim view = OpenView()
+        Raise(view.lvwFavorite, "DragDrop", Drop(Path.Combine(WorkDir, "Stamps")))
+        view.btnClose.PerformClick()
+        Assert.Equal({"b.png Stamps", "a.png Stamps_Red"}, ReadFavorites().Select(Function(s) Path.GetFileName(s.PointerFile) & " " & s.GroupName))
+    End Sub
+
+    <Fact>
     Public Sub DraggedItemsMoveToTheDropPlaceAndTakeItsGroup()
         WriteFavorites(Entry(StampFormID.NORMAL, 10, 10, group:="G1"), Entry(StampFormID.NORMAL, 20, 20, group:="G1"),
                        Entry(StampFormID.NORMAL, 30, 30, group:="G2"), Entry(StampFormID.NORMAL, 40, 40, group:="G2"))
