@@ -50,7 +50,8 @@ Public Class LaserPoitter
     Private _IsQuickSave As Boolean = False
     ''' <summary>
     ''' An upper bound of 255 gives 256 slots, 0 to 255. A free slot is Nothing. GetStampDataIndex
-    ''' fills the first free one and tsmStampClear_Click empties them.
+    ''' fills the first free one, tsmStampClear_Click empties them and Stamp_FormClosed empties
+    ''' the slot of a stamp that closes on its own.
     ''' </summary>
     Private _Stamps(255) As LaserPoitter_Stamp
 
@@ -194,6 +195,7 @@ Public Class LaserPoitter
             End If
             _Stamps(st).StartLocation = New Point(Me.Location.X, Me.Location.Y)
             _Stamps(st).StampIndex = st
+            AddHandler _Stamps(st).FormClosed, AddressOf Stamp_FormClosed
             _Stamps(st).BasePointer = _UsePointer.Clone()
             _Stamps(st).Show()
         Else
@@ -909,6 +911,10 @@ Public Class LaserPoitter
             Return -2
         End Try
     End Function
+
+    Private Sub Stamp_FormClosed(sender As Object, e As FormClosedEventArgs)
+        _Stamps(CType(sender, LaserPoitter_Stamp).StampIndex) = Nothing
+    End Sub
 
     Private Sub tsmStampClear_Click(sender As Object, e As EventArgs) Handles tsmStampClear.Click
         Dim ix As Integer

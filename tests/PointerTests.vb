@@ -156,6 +156,20 @@ Public Class PointerTests
     End Sub
 
     <Fact>
+    Public Sub AStampClosedByItsOwnMenuFreesItsSlot()
+        Dim frm = StartPointer()
+        Raise(frm, "DoubleClick", EventArgs.Empty)
+        Raise(frm, "DoubleClick", EventArgs.Empty)
+        Dim closed = Stamps().Single(Function(s) s.StampIndex = 0)
+        Dim kept = Stamps().Single(Function(s) s.StampIndex = 1)
+        closed.tsmClose.PerformClick()
+        frm.tsmStampUP.PerformClick()
+        Assert.False(kept.Visible)
+        Raise(frm, "DoubleClick", EventArgs.Empty)
+        Assert.Equal(0, Stamps().Single(Function(s) s IsNot kept).StampIndex)
+    End Sub
+
+    <Fact>
     Public Sub FavouriteAddWritesThePointerInUseRefusesItsTwinAndCtrlSAddsSilently()
         Dim frm = StartPointer()
         frm.tsmFavoAdd.PerformClick()
