@@ -266,11 +266,12 @@ Public Class F_FavoView
                             Dim ds() As String = IO.Directory.GetDirectories(filename)
                             Dim dfs() As String = fs.Concat(ds).ToArray
                             Dim gp() As String = filename.Split(IO.Path.DirectorySeparatorChar)
-                            ' The last path part names the group, e.g. "C:\Stamps\Red" gives
-                            ' "Red" ("/Stamps/Red" where the separator is "/").
-                            _grpNameList.Add(gp(gp.Count - 1))
 
                             If dfs.Count > 0 Then
+                                ' The last path part names the group, e.g. "C:\Stamps\Red" gives
+                                ' "Red" ("/Stamps/Red" where the separator is "/"). An empty
+                                ' folder names no group.
+                                _grpNameList.Add(gp(gp.Count - 1))
                                 ' The folder's files and subfolders go back through this same
                                 ' handler, so nesting is handled by recursion.
                                 Dim obj As New System.Windows.Forms.DataObject(System.Windows.Forms.DataFormats.FileDrop, dfs)

@@ -109,6 +109,21 @@ Public Class FavoViewTests
     End Sub
 
     <Fact>
+    Public Sub AnEmptyDroppedFolderNamesNoGroup()
+        Directory.CreateDirectory("Stamps")
+        Directory.CreateDirectory("Empty")
+        Directory.CreateDirectory(Path.Combine("S7", "b"))
+        Directory.CreateDirectory(Path.Combine("S7", "Red"))
+        MakeImage(Path.Combine("Stamps", "b.png"), Color.Blue)
+        MakeImage(Path.Combine("S7", "Red", "a.png"), Color.Blue)
+        Dim view = OpenView()
+        Raise(view.lvwFavorite, "DragDrop", Drop(Path.Combine(WorkDir, "Stamps"), Path.Combine(WorkDir, "Empty"), MakeImage("c3.png", Color.Blue)))
+        Raise(view.lvwFavorite, "DragDrop", Drop(Path.Combine(WorkDir, "S7")))
+        view.btnClose.PerformClick()
+        Assert.Equal({"b.png Stamps", "c3.png グループなし", "a.png S7_Red"}, ReadFavorites().Select(Function(s) Path.GetFileName(s.PointerFile) & " " & s.GroupName))
+    End Sub
+
+    <Fact>
     Public Sub DraggedItemsMoveToTheDropPlaceAndTakeItsGroup()
         WriteFavorites(Entry(StampFormID.NORMAL, 10, 10, group:="G1"), Entry(StampFormID.NORMAL, 20, 20, group:="G1"),
                        Entry(StampFormID.NORMAL, 30, 30, group:="G2"), Entry(StampFormID.NORMAL, 40, 40, group:="G2"))
