@@ -349,6 +349,14 @@ Public Class D_GroupMan
     End Sub
 
 
+    ' A group picked in a row's own combo cell goes to that row's stamp, so OK saves it and the
+    ' rebuilds above keep it. Cells(0) is the ID, the stamp's index in FavoStampsArray.
+    Private Sub dgvGroup_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles dgvGroup.CellValueChanged
+        If e.RowIndex >= 0 AndAlso dgvGroup.Columns(e.ColumnIndex).Name = "GroupName" Then
+            CType(_Pctrl.FavoStampsArray.Item(CInt(dgvGroup.Rows(e.RowIndex).Cells(0).Value)), C_stamp.StampData).GroupName = CStr(dgvGroup.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
+        End If
+    End Sub
+
     '一覧で選択されているポインタを変更対象に設定する
     Private Sub dgvGroup_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvGroup.CellClick
         ' RowIndex is -1 for the header row. Selecting the row puts the clicked cell's row in

@@ -26,8 +26,13 @@ Public Class GroupManTests
         Assert.Single(Answered)
         Assert.Equal({"0 G1", "1 G2", "2 G3"}, Rows(man))
         Assert.Contains("G3", man.cmbGroup.Items.Cast(Of String)())
+
+        man.dgvGroup.CurrentCell = man.dgvGroup.Rows(0).Cells("GroupName")
+        man.dgvGroup.BeginEdit(True)
+        CType(man.dgvGroup.EditingControl, ComboBox).SelectedItem = "G3"
+        man.dgvGroup.EndEdit()
         man.OK_Button.PerformClick()
-        Assert.Equal({"G1", "G2", "G3"}, ReadFavorites().Select(Function(s) s.GroupName))
+        Assert.Equal({"G3", "G2", "G3"}, ReadFavorites().Select(Function(s) s.GroupName))
     End Sub
 
     <Fact>
