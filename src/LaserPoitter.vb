@@ -665,8 +665,10 @@ Public Class LaserPoitter
                     If (16 + _BeforSize + iVal) >= nMaxHeight Then Exit Sub
                     Call ChangeFormCircle(_BeforSize + iVal, _BeforSize + iVal, (_BeforSize + iVal) * 2, (_BeforSize + iVal) * 2)
                 ElseIf iVal < 0 Then
+                    ' The width stays at 1 or more: at 0 the inner ellipse would fill the outer one
+                    ' and leave no ring, and 0 also means no width yet.
                     nMaxHeight = 16
-                    If (16 + _BeforSize + iVal) < nMaxHeight Then Exit Sub
+                    If (16 + _BeforSize + iVal) <= nMaxHeight Then Exit Sub
                     Call ChangeFormCircle(_BeforSize + iVal, _BeforSize + iVal, (_BeforSize + iVal) * 2, (_BeforSize + iVal) * 2)
                 End If
 
@@ -678,11 +680,14 @@ Public Class LaserPoitter
                     Call ChangeFormSquareFrame(4 + _BeforSize + iVal, 4 + _BeforSize + iVal, 8 + (_BeforSize + iVal) * 2, 8 + (_BeforSize + iVal) * 2)
                 ElseIf iVal < 0 Then
                     nMaxHeight = 16
-                    If (16 + _BeforSize + iVal) < nMaxHeight Then Exit Sub
+                    If (16 + _BeforSize + iVal) <= nMaxHeight Then Exit Sub
                     Call ChangeFormSquareFrame(4 + _BeforSize + iVal, 4 + _BeforSize + iVal, 8 + (_BeforSize + iVal) * 2, 8 + (_BeforSize + iVal) * 2)
 
                 End If
 
+            Else
+                ' The normal and square shapes have no ring or frame width to change.
+                Exit Sub
             End If
 
 

@@ -622,9 +622,9 @@ Public Class LaserPoitter_Stamp
                     End If
                 ElseIf delta < 0 Then
                     'ちょっと小さく
-                    If 16 + _BeforSize + delta < 16 Then
-                        ' Lower limit is a ring width of 0. Reaching exactly 0 means the next
-                        ' redraw falls back to the automatic width.
+                    If 16 + _BeforSize + delta <= 16 Then
+                        ' Lower limit is a ring width of 1. At 0 the inner ellipse would fill the
+                        ' outer one and leave no ring, and 0 means the automatic width.
                         Exit Sub
                     Else
                         ChangeFormCircle(_BeforSize + delta, _BeforSize + delta, (_BeforSize + delta) * 2, (_BeforSize + delta) * 2)
@@ -641,16 +641,17 @@ Public Class LaserPoitter_Stamp
                     End If
                 ElseIf delta < 0 Then
                     'ちょっと小さく
-                    If 16 + _BeforSize + delta < 16 Then
+                    If 16 + _BeforSize + delta <= 16 Then
                         Exit Sub
                     Else
                         ChangeFormSquareFrame(4 + _BeforSize + delta, 4 + _BeforSize + delta, 8 + (_BeforSize + delta) * 2, 8 + (_BeforSize + delta) * 2)
                     End If
                 End If
+            Else
+                ' The normal and square forms have no ring or frame width to change.
+                Exit Sub
             End If
 
-            ' Runs for every form. With the normal or square form shown, the stored ring width
-            ' changes without a redraw.
             _BeforSize = _BeforSize + delta
         Else
             ' A wheel turned toward the user (negative delta) grows the stamp by 10 px. A wheel

@@ -67,8 +67,10 @@ Public Class PointerTests
         Assert.Equal(New Size(30, 30), frm.Size)
 
         frm.tsmZoomReset.PerformClick()
-        frm.tsmCircle.PerformClick()
         Raise(frm, "KeyDown", New KeyEventArgs(Keys.W))
+        Raise(frm, "MouseWheel", Wheel(120))
+        frm.tsmCircle.PerformClick()
+        Assert.Equal(10, PrivateField(frm, "_BeforSize").GetValue(frm))
         For i = 1 To 20
             Raise(frm, "MouseWheel", Wheel(-120))
         Next
@@ -77,6 +79,10 @@ Public Class PointerTests
         Assert.Equal(21, PrivateField(frm, "_BeforSize").GetValue(frm))
         Assert.True(Covers(frm.Region, 20, 40))
         Assert.False(Covers(frm.Region, 40, 40))
+        For i = 1 To 25
+            Raise(frm, "MouseWheel", Wheel(120))
+        Next
+        Assert.Equal(1, PrivateField(frm, "_BeforSize").GetValue(frm))
         Raise(frm, "KeyUp", New KeyEventArgs(Keys.W))
 
         frm.tsmSquare.PerformClick()

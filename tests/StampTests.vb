@@ -26,6 +26,12 @@ Public Class StampTests
         Assert.True(st.tsmCircle.Checked)
         Assert.True(Covers(st.Region, 5, 50))
         Assert.False(Covers(st.Region, 50, 50))
+        Raise(st, "KeyDown", New KeyEventArgs(Keys.W))
+        For i = 1 To 12
+            Raise(st, "MouseWheel", Wheel(120))
+        Next
+        Assert.Equal(1, st.CircleSize)
+        Raise(st, "KeyUp", New KeyEventArgs(Keys.W))
 
         Raise(st, "MouseDown", New MouseEventArgs(MouseButtons.Left, 1, 10, 10, 0))
         Raise(st, "MouseMove", New MouseEventArgs(MouseButtons.Left, 0, 30, 25, 0))
@@ -35,6 +41,9 @@ Public Class StampTests
         Assert.Equal(New Size(110, 110), st.Size)
         st.tsmSquare.PerformClick()
         Assert.True(Covers(st.Region, 50, 50))
+        Raise(st, "KeyDown", New KeyEventArgs(Keys.W))
+        Raise(st, "MouseWheel", Wheel(120))
+        Raise(st, "KeyUp", New KeyEventArgs(Keys.W))
         st.tsmUseBitmap.PerformClick()
         Assert.False(st.pbxSampImage.Visible)
 
@@ -42,6 +51,7 @@ Public Class StampTests
         Assert.Equal(New Rectangle(220, 165, 100, 100), st.Bounds)
         Assert.True(st.tsmCircle.Checked)
         Assert.False(Covers(st.Region, 50, 50))
+        Assert.Equal(10, st.CircleSize)
         Assert.True(st.pbxSampImage.Visible)
         Assert.Equal(Color.Lime, st.BackColor)
         st.tsmClose.PerformClick()
