@@ -426,6 +426,10 @@ Public Class LaserPoitter
 
             pbxPointer.Width = Me.Width
             pbxPointer.Height = Me.Height
+            ' A missing or unreadable file throws here, before the previous canvas is disposed, so
+            ' the picture box keeps showing it. The empty Catch leaves the region, _BeforSize and
+            ' StampForm as they were.
+            pImage = Image.FromFile(pointerImageFile)
             ' The previous canvas is disposed before the picture box is given the new one.
             If pCanvas IsNot Nothing Then
                 pCanvas.Dispose()
@@ -434,9 +438,7 @@ Public Class LaserPoitter
             pGraph = Graphics.FromImage(pCanvas)
             ' Image.FromFile keeps the file locked until the image is disposed. So the image is
             ' drawn into a private canvas and disposed at once: the picture box shows only pCanvas
-            ' and the file stays free. A missing or unreadable file throws here, and the empty
-            ' Catch leaves the region, _BeforSize and StampForm as they were.
-            pImage = Image.FromFile(pointerImageFile)
+            ' and the file stays free.
             pGraph.DrawImage(pImage, 0, 0, pbxPointer.Width, pbxPointer.Height)
             pImage.Dispose()
             pGraph.Dispose()
@@ -466,12 +468,12 @@ Public Class LaserPoitter
 
             pbxPointer.Width = Me.Width
             pbxPointer.Height = Me.Height
+            pImage = Image.FromFile(pointerImageFile)
             If pCanvas IsNot Nothing Then
                 pCanvas.Dispose()
             End If
             pCanvas = New Bitmap(pbxPointer.Width, pbxPointer.Height)
             pGraph = Graphics.FromImage(pCanvas)
-            pImage = Image.FromFile(pointerImageFile)
             pGraph.DrawImage(pImage, 0, 0, pbxPointer.Width, pbxPointer.Height)
             pImage.Dispose()
             pGraph.Dispose()
@@ -528,12 +530,12 @@ Public Class LaserPoitter
         Try
             pbxPointer.Width = Me.Width
             pbxPointer.Height = Me.Height
+            pImage = Image.FromFile(pointerImageFile)
             If pCanvas IsNot Nothing Then
                 pCanvas.Dispose()
             End If
             pCanvas = New Bitmap(pbxPointer.Width, pbxPointer.Height)
             pGraph = Graphics.FromImage(pCanvas)
-            pImage = Image.FromFile(pointerImageFile)
             pGraph.DrawImage(pImage, 0, 0, pbxPointer.Width, pbxPointer.Height)
             pImage.Dispose()
             pGraph.Dispose()
@@ -567,12 +569,12 @@ Public Class LaserPoitter
 
             pbxPointer.Width = Me.Width
             pbxPointer.Height = Me.Height
+            pImage = Image.FromFile(pointerImageFile)
             If pCanvas IsNot Nothing Then
                 pCanvas.Dispose()
             End If
             pCanvas = New Bitmap(pbxPointer.Width, pbxPointer.Height)
             pGraph = Graphics.FromImage(pCanvas)
-            pImage = Image.FromFile(pointerImageFile)
             pGraph.DrawImage(pImage, 0, 0, pbxPointer.Width, pbxPointer.Height)
             pImage.Dispose()
             pGraph.Dispose()

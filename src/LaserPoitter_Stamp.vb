@@ -355,6 +355,11 @@ Public Class LaserPoitter_Stamp
             pbxSampImage.Width = Me.Width
             pbxSampImage.Height = Me.Height
 
+            ' The file is read again on every redraw and disposed right after drawing. If it
+            ' cannot be read, the catch below also skips the region and position steps, and the
+            ' old canvas, not yet disposed, stays in the picture box.
+            pImage = Image.FromFile(Me.pImageFile)
+
             If Not pCanvas Is Nothing Then
                 pCanvas.Dispose()
             End If
@@ -362,9 +367,6 @@ Public Class LaserPoitter_Stamp
             pCanvas = New Bitmap(pbxSampImage.Width, pbxSampImage.Height)
             pGraph = Graphics.FromImage(pCanvas)
 
-            ' The file is read again on every redraw and disposed right after drawing. If it
-            ' cannot be read, the catch below also skips the region and position steps.
-            pImage = Image.FromFile(Me.pImageFile)
             pGraph.DrawImage(pImage, 0, 0, pbxSampImage.Width, pbxSampImage.Height)
             pImage.Dispose()
 
@@ -402,6 +404,8 @@ Public Class LaserPoitter_Stamp
             pbxSampImage.Width = Me.Width
             pbxSampImage.Height = Me.Height
 
+            pImage = Image.FromFile(Me.pImageFile)
+
             If Not pCanvas Is Nothing Then
                 pCanvas.Dispose()
             End If
@@ -409,7 +413,6 @@ Public Class LaserPoitter_Stamp
             pCanvas = New Bitmap(pbxSampImage.Width, pbxSampImage.Height)
             pGraph = Graphics.FromImage(pCanvas)
 
-            pImage = Image.FromFile(Me.pImageFile)
             pGraph.DrawImage(pImage, 0, 0, pbxSampImage.Width, pbxSampImage.Height)
             pImage.Dispose()
 
@@ -472,6 +475,8 @@ Public Class LaserPoitter_Stamp
             pbxSampImage.Width = Me.Width
             pbxSampImage.Height = Me.Height
 
+            pImage = Image.FromFile(Me.pImageFile)
+
             If Not pCanvas Is Nothing Then
                 pCanvas.Dispose()
             End If
@@ -479,7 +484,6 @@ Public Class LaserPoitter_Stamp
             pCanvas = New Bitmap(pbxSampImage.Width, pbxSampImage.Height)
             pGraph = Graphics.FromImage(pCanvas)
 
-            pImage = Image.FromFile(Me.pImageFile)
             pGraph.DrawImage(pImage, 0, 0, pbxSampImage.Width, pbxSampImage.Height)
             pImage.Dispose()
 
@@ -515,6 +519,8 @@ Public Class LaserPoitter_Stamp
             pbxSampImage.Width = Me.Width
             pbxSampImage.Height = Me.Height
 
+            pImage = Image.FromFile(Me.pImageFile)
+
             If Not pCanvas Is Nothing Then
                 pCanvas.Dispose()
             End If
@@ -522,7 +528,6 @@ Public Class LaserPoitter_Stamp
             pCanvas = New Bitmap(pbxSampImage.Width, pbxSampImage.Height)
             pGraph = Graphics.FromImage(pCanvas)
 
-            pImage = Image.FromFile(Me.pImageFile)
             pGraph.DrawImage(pImage, 0, 0, pbxSampImage.Width, pbxSampImage.Height)
             pImage.Dispose()
 

@@ -120,6 +120,9 @@ Public Class PointerTests
         File.WriteAllText("note.txt", "text")
         Raise(frm, "DragDrop", Drop(Path.Combine(WorkDir, "note.txt")))
         Assert.Equal(Color.Blue.ToArgb(), Pixel(frm.pbxPointer.Image, 40, 40))
+        File.WriteAllText("bad.png", "text")
+        Raise(frm, "DragDrop", Drop(Path.Combine(WorkDir, "bad.png")))
+        Assert.Equal(Color.Blue.ToArgb(), Pixel(frm.pbxPointer.Image, 40, 40))
     End Sub
 
     <Fact>

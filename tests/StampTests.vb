@@ -46,6 +46,9 @@ Public Class StampTests
         Raise(st, "KeyUp", New KeyEventArgs(Keys.W))
         st.tsmUseBitmap.PerformClick()
         Assert.False(st.pbxSampImage.Visible)
+        File.WriteAllText("bad.png", "text")
+        Raise(st, "DragDrop", Drop(Path.Combine(WorkDir, "bad.png")))
+        Assert.Equal(Color.Red.ToArgb(), Pixel(st.pbxSampImage.Image, 50, 50))
 
         st.tsmZoomReset.PerformClick()
         Assert.Equal(New Rectangle(220, 165, 100, 100), st.Bounds)
