@@ -235,6 +235,15 @@ Public Class F_FavoView
                             End If
                             addData.GroupName = _Gname
 
+                            ' An image that can't be read is reported and left out; the other
+                            ' files still go in.
+                            Try
+                                addBmp = New Bitmap(addData.PointerFile)
+                            Catch ex As Exception
+                                MessageBox.Show(ex.Message)
+                                Continue For
+                            End Try
+
                             '形状
                             If rdoNormal.Checked Then
                                 addData.StampForm = C_stamp.StampData.StampFormID.NORMAL
@@ -251,7 +260,6 @@ Public Class F_FavoView
                             _StampCtrl.FavoStampsArray.Add(addData)
 
                             'イメージ追加
-                            addBmp = New Bitmap(addData.PointerFile)
                             imgListL.Images.Add(addBmp)
 
                             'リスト追加
@@ -395,15 +403,16 @@ Public Class F_FavoView
             imgListL.Images.Clear()
             MakeListView()
 
-            'グループ表示（すでに表示されていないと項目選択ができない
-            If _grpNameList.Count > 0 Then
-                ' Each nested call for a folder removes that folder's name when it ends, so the
-                ' list works as a stack of open folder names. The outermost call finds it empty.
-                _grpNameList.RemoveAt(_grpNameList.Count - 1)
-            End If
-
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+        Finally
+            'グループ表示（すでに表示されていないと項目選択ができない
+            If _grpNameList.Count > 0 Then
+                ' Each nested call for a folder removes that folder's name when it ends, even on
+                ' an error, so the list works as a stack of open folder names. The outermost
+                ' call finds it empty.
+                _grpNameList.RemoveAt(_grpNameList.Count - 1)
+            End If
         End Try
 
     End Sub

@@ -88,7 +88,9 @@ Public Class FavoViewTests
         view.rdoSquare.Checked = True
         Dim img = MakeImage("a.png", Color.Blue)
         File.WriteAllText("b.txt", "text")
-        Raise(view.lvwFavorite, "DragDrop", Drop(img, Path.Combine(WorkDir, "b.txt")))
+        File.WriteAllText("bad.png", "text")
+        Raise(view.lvwFavorite, "DragDrop", Drop(Path.Combine(WorkDir, "bad.png"), img, Path.Combine(WorkDir, "b.txt")))
+        Assert.Single(Answered)
         Assert.Equal(1, view.lvwFavorite.Items.Count)
         view.btnClose.PerformClick()
         Dim saved = ReadFavorites().Single()
@@ -109,18 +111,22 @@ Public Class FavoViewTests
     End Sub
 
     <Fact>
-    Public Sub AnEmptyDroppedFolderNamesNoGroup()
+    Public Sub AnEmptyOrFailingDroppedFolderNamesNoGroup()
         Directory.CreateDirectory("Stamps")
         Directory.CreateDirectory("Empty")
         Directory.CreateDirectory(Path.Combine("S7", "b"))
         Directory.CreateDirectory(Path.Combine("S7", "Red"))
+        Directory.CreateDirectory("Notes")
+        File.WriteAllText(Path.Combine("Notes", "readme"), "text")
         MakeImage(Path.Combine("Stamps", "b.png"), Color.Blue)
         MakeImage(Path.Combine("S7", "Red", "a.png"), Color.Blue)
         Dim view = OpenView()
         Raise(view.lvwFavorite, "DragDrop", Drop(Path.Combine(WorkDir, "Stamps"), Path.Combine(WorkDir, "Empty"), MakeImage("c3.png", Color.Blue)))
         Raise(view.lvwFavorite, "DragDrop", Drop(Path.Combine(WorkDir, "S7")))
+        Raise(view.lvwFavorite, "DragDrop", Drop(Path.Combine(WorkDir, "Notes"), MakeImage("d.png", Color.Blue)))
+        Assert.Single(Answered)
         view.btnClose.PerformClick()
-        Assert.Equal({"b.png Stamps", "c3.png グループなし", "a.png S7_Red"}, ReadFavorites().Select(Function(s) Path.GetFileName(s.PointerFile) & " " & s.GroupName))
+        Assert.Equal({"b.png Stamps", "c3.png グループなし", "a.png S7_Red", "d.png グループなし"}, ReadFavorites().Select(Function(s) Path.GetFileName(s.PointerFile) & " " & s.GroupName))
     End Sub
 
     <Fact>
