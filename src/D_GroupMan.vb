@@ -12,9 +12,13 @@ Public Class D_GroupMan
 #Region "DIALOG展開時処理"
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
+        ' This is the only place the edited list is saved. If that fails, the dialog stays open
+        ' with the edits.
+        If Not _Pctrl.XMLWrite() Then
+            MessageBox.Show("保存に失敗しました", "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Exit Sub
+        End If
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
-        ' This is the only place the edited list is saved.
-        _Pctrl.XMLWrite()
         Me.Close()
     End Sub
 

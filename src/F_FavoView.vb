@@ -104,8 +104,11 @@ Public Class F_FavoView
 
         'データを保存
         Try
-            ' A failed save is ignored and the window still closes.
-            _StampCtrl.XMLWrite()
+            ' A failed save is reported and the window stays open, so the edits are not lost.
+            If Not _StampCtrl.XMLWrite() Then
+                MessageBox.Show("保存に失敗しました", "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Exit Sub
+            End If
         Catch ex As Exception
 
         End Try
@@ -975,7 +978,12 @@ Public Class F_FavoView
             'いったん保存してから再度読み込む
 
             '一度ファイルに書き込む
-            _StampCtrl.XMLWrite()
+            ' If that fails, the dialog is not opened: on OK this list would be read back from the
+            ' old file and the edits lost.
+            If Not _StampCtrl.XMLWrite() Then
+                MessageBox.Show("保存に失敗しました", "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Exit Sub
+            End If
 
             'グループを管理する画面を表示
             Dim dlgGrpMan As New D_GroupMan

@@ -80,6 +80,14 @@ Public Class FavoViewTests
         cancelled.btnCancel.PerformClick()
         Assert.Equal({30, 50}, ReadFavorites().Select(Function(s) s.Width))
         Assert.Equal(-1, cancelled.SelectIndex)
+
+        Dim locked = OpenView()
+        File.Delete(Path.Combine("Data", "FavoriteStamps.xml"))
+        Directory.CreateDirectory(Path.Combine("Data", "FavoriteStamps.xml"))
+        locked.btnGroup.PerformClick()
+        locked.btnClose.PerformClick()
+        Assert.False(locked.IsDisposed)
+        Assert.Equal({"確認", "確認"}, Answered)
     End Sub
 
     <Fact>

@@ -31,6 +31,12 @@ Public Class GroupManTests
         man.dgvGroup.BeginEdit(True)
         CType(man.dgvGroup.EditingControl, ComboBox).SelectedItem = "G3"
         man.dgvGroup.EndEdit()
+        File.Delete(Path.Combine("Data", "FavoriteStamps.xml"))
+        Directory.CreateDirectory(Path.Combine("Data", "FavoriteStamps.xml"))
+        man.OK_Button.PerformClick()
+        Assert.Equal(2, Answered.Count)
+        Assert.False(man.IsDisposed)
+        Directory.Delete(Path.Combine("Data", "FavoriteStamps.xml"))
         man.OK_Button.PerformClick()
         Assert.Equal({"G3", "G2", "G3"}, ReadFavorites().Select(Function(s) s.GroupName))
     End Sub
