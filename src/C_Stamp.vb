@@ -25,12 +25,11 @@ Public Class C_stamp
             ' cannot be read by the other.
             Dim serializer As New System.Xml.Serialization.XmlSerializer(GetType(ArrayList), extraTypeList)
             'UTF8でXMLファイルを読込
-            Dim sr As New StreamReader(Path.Combine(appPath, XMLFileName), New System.Text.UTF8Encoding(False))
-
             ' The whole list is replaced only when parsing succeeds. On any exception the old list
-            ' stays and the result is False.
-            Me.FavoStampsArray = CType(serializer.Deserialize(sr), ArrayList)
-            sr.Close()
+            ' stays, the file is closed and the result is False.
+            Using sr As New StreamReader(Path.Combine(appPath, XMLFileName), New System.Text.UTF8Encoding(False))
+                Me.FavoStampsArray = CType(serializer.Deserialize(sr), ArrayList)
+            End Using
 
             Return True
         Catch ex As Exception
@@ -50,11 +49,10 @@ Public Class C_stamp
 
             Dim serializer As New System.Xml.Serialization.XmlSerializer(GetType(ArrayList), extraTypeList)
             'UTF8でXMLファイルを書き込む
-            Dim sw As New StreamWriter(Path.Combine(appPath, XMLFileName), False, New System.Text.UTF8Encoding(False))
-            'シリアル化し、XMLファイルに保存する
-            serializer.Serialize(sw, Me.FavoStampsArray)
-            '閉じる
-            sw.Close()
+            Using sw As New StreamWriter(Path.Combine(appPath, XMLFileName), False, New System.Text.UTF8Encoding(False))
+                'シリアル化し、XMLファイルに保存する
+                serializer.Serialize(sw, Me.FavoStampsArray)
+            End Using
             Return True
         Catch ex As Exception
             Return False
