@@ -271,6 +271,7 @@ Module M_Common
                 gra.FillEllipse(Brushes.White, gra.ClipBounds)
                 Dim brush_In As New SolidBrush(ColorTranslator.FromHtml(item.StampColor))
                 gra.FillEllipse(brush_In, circleX, circleY, circleW, circleH)
+                brush_In.Dispose()
                 brush_In = New SolidBrush(Color.White)
 
                 ' Covering the centre with white, inset 4 pixels, leaves a 4-pixel ring. At the
@@ -284,7 +285,7 @@ Module M_Common
 
                 Dim brush_In As New SolidBrush(Color.White)
                 gra.FillEllipse(brush_In, circleX + 4, circleY + 4, circleW - 8, circleH - 8)
-
+                brush_In.Dispose()
 
                 curImage.Dispose()
             End If
@@ -409,6 +410,7 @@ Module M_Common
                              New Point(circleX + circleW - 4, circleY + 4),
                              New Point(circleX + circleW - 4, circleY + circleH - 4),
                              New Point(circleX + 4, circleY + circleH - 4)}
+                brush_In.Dispose()
                 brush_In = New SolidBrush(Color.White)
                 gra.FillPolygon(brush_In, pnts, FillMode.Winding)
                 brush_In.Dispose()
