@@ -995,6 +995,7 @@ Public Class F_FavoView
                 If _StampCtrl.XMLRead() Then
                     lvwFavorite.BeginUpdate()
                     lvwFavorite.Clear()
+                    imgListL.Images.Clear()
                     MakeListView()
                     lvwFavorite.EndUpdate()
                 End If
@@ -1058,6 +1059,7 @@ Public Class F_FavoView
             'リスト再生成
             lvwFavorite.BeginUpdate()
             lvwFavorite.Clear()
+            imgListL.Images.Clear()
             MakeListView()
             lvwFavorite.EndUpdate()
         Catch ex As Exception
