@@ -1221,7 +1221,7 @@ Public Class LaserPoitter
                 MessageBox.Show("登録に失敗しました", "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         Catch ex As Exception
-
+            MessageBox.Show("登録に失敗しました", "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         Finally
             _IsQuickSave = False
         End Try

@@ -1122,7 +1122,7 @@ Public Class LaserPoitter_Stamp
             End If
 
         Catch ex As Exception
-
+            MessageBox.Show("登録に失敗しました", "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         Finally
 
             ' Runs on every exit, including the duplicate-stamp Exit Sub and any exception.
