@@ -84,10 +84,13 @@ Public Class LaserPoitter
 
             ' The last dropped file with a listed extension wins. The match is case sensitive, so
             ' mixed case such as "Jpg" is ignored. If nothing matches, the current image stays but
-            ' the pointer is still redrawn with the image shown.
+            ' the pointer is still redrawn with the image shown. A listed file that can't be read
+            ' as an image throws before it is taken, and the drop changes nothing: every redraw
+            ' would fail on it.
             For Each f As String In fileName
                 Select Case IO.Path.GetExtension(f).Replace(".", "")
                     Case "png", "jpg", "gif", "bmp", "exif", "tiff", "JPG", "PNG", "GIF", "PIC", "BMP", "EXIF", "TIFF"
+                        Image.FromFile(f).Dispose()
                         pointerImageFile = f
                 End Select
             Next

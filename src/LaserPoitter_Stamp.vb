@@ -171,7 +171,8 @@ Public Class LaserPoitter_Stamp
 
         Try
             ' Only the last file with an accepted extension is kept. Extensions match only in all
-            ' lower or all upper case, and PIC only in upper case.
+            ' lower or all upper case, and PIC only in upper case. One that can't be read as an
+            ' image throws before it is kept, and the drop changes nothing.
             TmpImageFile = e.Data.GetData(DataFormats.FileDrop, False)
             '画像を変更するよう設定する
 
@@ -187,6 +188,7 @@ Public Class LaserPoitter_Stamp
                     Case Else
                         Continue For
                 End Select
+                Image.FromFile(outImageFile).Dispose()
                 pImageFile = outImageFile
             Next
 

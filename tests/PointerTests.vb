@@ -122,6 +122,10 @@ Public Class PointerTests
         Assert.Equal(Color.Blue.ToArgb(), Pixel(frm.pbxPointer.Image, 40, 40))
         File.WriteAllText("bad.png", "text")
         Raise(frm, "DragDrop", Drop(Path.Combine(WorkDir, "bad.png")))
+        Raise(frm, "MouseWheel", Wheel(-120))
+        Assert.Equal(New Size(90, 90), frm.pbxPointer.Image.Size)
+        File.Delete("blue.png")
+        Raise(frm, "MouseWheel", Wheel(120))
         Assert.Equal(Color.Blue.ToArgb(), Pixel(frm.pbxPointer.Image, 40, 40))
     End Sub
 
