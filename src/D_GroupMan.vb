@@ -247,7 +247,7 @@ Public Class D_GroupMan
 
             ' Repeat while the call reports DELETE; any other result ends the loop.
             Do
-                delStampRes = M_Common.DummyStampDelete(wkSelGroupName, _Pctrl.FavoStampsArray)
+                delStampRes = M_Common.DuplicateStampDelete(wkSelGroupName, _Pctrl.FavoStampsArray)
             Loop While delStampRes = M_Common.RESULT_DELETE.DELETE
 
             ' The rows are rebuilt so that the IDs match the array indexes after removal.

@@ -42,7 +42,7 @@ Module M_Common
     ''' <summary>
     ''' Empty lst gives NO_DELETE. An out-of-range frmId throws inside the Try and gives NG.
     ''' </summary>
-    Public Function DummyStampDelete(ByVal frmId As Integer, ByVal lst As ArrayList) As RESULT_DELETE
+    Public Function DuplicateStampDelete(ByVal frmId As Integer, ByVal lst As ArrayList) As RESULT_DELETE
         Try
             Dim foundStatus As Integer = 0
             For Each Ditm As C_stamp.StampData In lst
@@ -78,7 +78,7 @@ Module M_Common
     ''' Ungroups every stamp in grpname and drops stamps that would then duplicate one another.
     ''' Returns DELETE if anything was queued, and NG on any exception.
     ''' </summary>
-    Public Function DummyStampDelete(ByVal grpname As String, ByRef lst As ArrayList) As RESULT_DELETE
+    Public Function DuplicateStampDelete(ByVal grpname As String, ByRef lst As ArrayList) As RESULT_DELETE
         Try
             Dim res As New ArrayList
             For Each itm As C_stamp.StampData In lst

@@ -70,7 +70,7 @@ Public Class RuleTests
         Dim twin = Entry(StampFormID.NORMAL, 100, 100)
         Dim other = Entry(StampFormID.NORMAL, 50, 50)
         Dim lst As New ArrayList From {inUse, twin, other}
-        Assert.Equal(M_Common.RESULT_DELETE.DELETE, M_Common.DummyStampDelete("G", lst))
+        Assert.Equal(M_Common.RESULT_DELETE.DELETE, M_Common.DuplicateStampDelete("G", lst))
         Assert.Equal(New Object() {inUse, other}, lst.ToArray())
         Assert.Equal("グループなし", inUse.GroupName)
         Assert.True(inUse.IsUseThis)
