@@ -44,28 +44,28 @@ Module M_Common
     ''' </summary>
     Public Function DuplicateStampDelete(ByVal frmId As Integer, ByVal lst As ArrayList) As RESULT_DELETE
         Try
-            Dim foundStatus As Integer = 0
+            Dim idx As Integer = 0
             For Each Ditm As C_stamp.StampData In lst
-                ' Compares the entry at foundStatus with the one at frmId on every field, group
+                ' Compares the entry at idx with the one at frmId on every field, group
                 ' included. The entry at frmId is kept and the other matching entry is removed.
-                If (foundStatus <> frmId AndAlso
-                    (DirectCast(lst.Item(foundStatus), C_stamp.StampData).CircleWide = DirectCast(lst.Item(frmId), C_stamp.StampData).CircleWide And
-                    DirectCast(lst.Item(foundStatus), C_stamp.StampData).GroupName = DirectCast(lst.Item(frmId), C_stamp.StampData).GroupName And
-                    DirectCast(lst.Item(foundStatus), C_stamp.StampData).Height = DirectCast(lst.Item(frmId), C_stamp.StampData).Height And
-                    DirectCast(lst.Item(foundStatus), C_stamp.StampData).PointerFile = DirectCast(lst.Item(frmId), C_stamp.StampData).PointerFile And
-                    DirectCast(lst.Item(foundStatus), C_stamp.StampData).StampColor = DirectCast(lst.Item(frmId), C_stamp.StampData).StampColor And
-                    DirectCast(lst.Item(foundStatus), C_stamp.StampData).StampForm = DirectCast(lst.Item(frmId), C_stamp.StampData).StampForm And
-                    DirectCast(lst.Item(foundStatus), C_stamp.StampData).Width = DirectCast(lst.Item(frmId), C_stamp.StampData).Width)) Then
+                If (idx <> frmId AndAlso
+                    (DirectCast(lst.Item(idx), C_stamp.StampData).CircleWide = DirectCast(lst.Item(frmId), C_stamp.StampData).CircleWide And
+                    DirectCast(lst.Item(idx), C_stamp.StampData).GroupName = DirectCast(lst.Item(frmId), C_stamp.StampData).GroupName And
+                    DirectCast(lst.Item(idx), C_stamp.StampData).Height = DirectCast(lst.Item(frmId), C_stamp.StampData).Height And
+                    DirectCast(lst.Item(idx), C_stamp.StampData).PointerFile = DirectCast(lst.Item(frmId), C_stamp.StampData).PointerFile And
+                    DirectCast(lst.Item(idx), C_stamp.StampData).StampColor = DirectCast(lst.Item(frmId), C_stamp.StampData).StampColor And
+                    DirectCast(lst.Item(idx), C_stamp.StampData).StampForm = DirectCast(lst.Item(frmId), C_stamp.StampData).StampForm And
+                    DirectCast(lst.Item(idx), C_stamp.StampData).Width = DirectCast(lst.Item(frmId), C_stamp.StampData).Width)) Then
                     ' Removing from lst while its For Each is still running would break the
                     ' enumeration, so the method returns at once. Only one duplicate goes per
                     ' call. If the removed index is below frmId, the kept stamp now sits at frmId
                     ' - 1.
-                    lst.RemoveAt(foundStatus)
+                    lst.RemoveAt(idx)
                     Return RESULT_DELETE.DELETE
                 End If
-                ' foundStatus is the index of the current element and stays in step with the For
-                ' Each, so lst.Item(foundStatus) is the same element as Ditm.
-                foundStatus += 1
+                ' idx is the index of the current element and stays in step with the For
+                ' Each, so lst.Item(idx) is the same element as Ditm.
+                idx += 1
             Next
 
             Return RESULT_DELETE.NO_DELETE
