@@ -358,12 +358,12 @@ Public Class F_FavoView
                 End If
 
                 '選択されたアイテムを追加する
-                Dim Derei As Integer = 0
+                Dim offset As Integer = 0
                 Dim stBef As C_stamp.StampData
                 Dim stClone As C_stamp.StampData
                 ' Every selected entry moves, in ascending index order, not only the dragged item.
                 For i As Integer = 0 To selLItems.Count - 1
-                    stBef = _StampCtrl.FavoStampsArray.Item(selLItems(i) + Derei)
+                    stBef = _StampCtrl.FavoStampsArray.Item(selLItems(i) + offset)
                     stClone = stBef.Clone
                     stClone.GroupName = addGroup.GroupName
 
@@ -383,14 +383,14 @@ Public Class F_FavoView
                         If i + 1 < selLItems.Count Then
                             ' Past targetIndex the insert and the removal cancel out, so the next
                             ' entry is read at its original index.
-                            If selLItems(i + 1) + Derei > targetIndex Then
-                                Derei = 0
+                            If selLItems(i + 1) + offset > targetIndex Then
+                                offset = 0
                                 Continue For
                             End If
                         End If
 
                         '挿入するインデックスより前方にある場合はオフセットする
-                        Derei = Derei - 1
+                        offset = offset - 1
                     End If
                 Next
 
@@ -1090,11 +1090,11 @@ Public Class F_FavoView
 
             ' The column serves only as a list of distinct group names in first-seen order.
             ' Nothing is returned on any error.
-            Dim ddd As New DataGridViewComboBoxColumn()
+            Dim grpCmbCol As New DataGridViewComboBoxColumn()
             Dim addOK As Boolean = True
             For Each st As C_stamp.StampData In _StampCtrl.FavoStampsArray
                 'すでにグループ名が追加されているかチェック
-                For Each item As String In ddd.Items
+                For Each item As String In grpCmbCol.Items
                     If st.GroupName = item Then
                         addOK = False
                         Exit For
@@ -1103,17 +1103,17 @@ Public Class F_FavoView
 
                 If addOK Then
                     'グループ名の取得
-                    ddd.Items.Add(st.GroupName)
+                    grpCmbCol.Items.Add(st.GroupName)
                 End If
 
                 'フラグ初期化
                 addOK = True
             Next
 
-            ddd.DisplayStyleForCurrentCellOnly = True
-            ddd.DataPropertyName = "GroupName"
-            ddd.Name = "GroupName"
-            Return ddd
+            grpCmbCol.DisplayStyleForCurrentCellOnly = True
+            grpCmbCol.DataPropertyName = "GroupName"
+            grpCmbCol.Name = "GroupName"
+            Return grpCmbCol
 
         Catch ex As Exception
             Return Nothing
