@@ -1124,7 +1124,7 @@ Public Class LaserPoitter
         End If
     End Sub
 
-    Private Sub tsmStampNCBColor_Click(sender As Object, e As EventArgs) Handles tsmStampFormNCBColor.Click
+    Private Sub tsmStampFormNCBColor_Click(sender As Object, e As EventArgs) Handles tsmStampFormNCBColor.Click
         If clrDlg.ShowDialog(Me) = DialogResult.OK Then
             tsmStampFormNCBColor.BackColor = clrDlg.Color
             tsmStampFormCircleNoBitmap_Click(sender, e)
