@@ -78,8 +78,7 @@ Public Class C_stamp
                 If ptr.IsUseThis Then
                     ' The caller gets a copy with IsUseThis False. Editing it never changes the
                     ' stored entry.
-                    Dim newData As StampData = ptr.Clone()
-                    Return newData
+                    Return ptr.Clone()
                 End If
             Next
             Return Nothing

@@ -30,8 +30,6 @@ Public Class D_GroupMan
 
     Private Sub D_GroupMan_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
-            Dim wkStampArray As New ArrayList
-
             ' If reading fails, loading stops here and the grid is left unbound, with no rows or
             ' group list.
             If Not _Pctrl.XMLRead() Then
@@ -237,8 +235,6 @@ Public Class D_GroupMan
             Dim wkSelGroupName As String
             wkSelGroupName = CStr(cmbGroup.SelectedValue)
 
-            '先に表示フィールド取得
-            Dim selectionstart As Integer = cmbGroup.SelectedIndex
             '先にコンボボックスのバインドを外す（Delete後だと例外となつてしまう）
             cmbGroup.DataSource = Nothing
 

@@ -188,10 +188,6 @@ Module M_Common
             Dim circleY As Integer = CInt(25 - circleH / 2)
 
 
-            Dim pnts() As Point = {New Point(circleX, circleY),
-                             New Point(circleX + circleW, circleY),
-                             New Point(circleX + circleW, circleY + circleH),
-                             New Point(circleX, circleY + circleH)}
             Dim curImage As Image
 
             ''**********************
@@ -254,10 +250,6 @@ Module M_Common
             Dim circleY As Integer = CInt(25 - circleH / 2)
 
 
-            Dim pnts() As Point = {New Point(circleX, circleY),
-                             New Point(circleX + circleW, circleY),
-                             New Point(circleX + circleW, circleY + circleH),
-                             New Point(circleX, circleY + circleH)}
             Dim curImage As Image
 
             ''**********************
